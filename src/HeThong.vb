@@ -1,0 +1,107 @@
+Public Class HeThong
+    Private dtInfo As DataTable
+    Private o As sys_ConData.sys_ConData
+    Public lg As String = "v"
+    Private strUser As String = ""
+    Public Sub New()
+        InitializeComponent()
+        o = New sys_ConData.sys_ConData
+        lg = "v"
+    End Sub
+    Private Sub HeThong_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        Try
+            LoadData()
+        Catch ex As Exception
+            Me.Close()
+        End Try
+    End Sub
+
+    Private Sub btnF4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLuu.Click
+        Try
+            g.aaDeleteRowNull()
+            SaveData()
+            MsgBox("Lưu thành công!", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+        Catch ex As Exception
+            MsgBox("Lưu thất bại!" + vbCrLf + ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+        End Try
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        SaveFormatGrid(g, "HeThong.g")
+    End Sub
+
+#Region "Function"
+
+    Private Sub GetData()
+        Try
+            Dim sSql As String = "select * from S00T_HeThong where Field1='1'"
+            dtInfo = o.ExecQuery_ReturnTable(sSql)
+        Catch ex As Exception
+            MsgBox("Không lấy được dữ liệu." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+            Throw ex
+        End Try
+    End Sub
+
+    Private Sub SaveData()
+        Try
+            o.BeginTransaction()
+            o.Add_NewCommand("SELECT * FROM S00T_HeThong", sys_ConData.sys_ConData.cmdType.TableDirect)
+            o.UpdateTable(o.Get_NewCommand(), dtInfo)
+            Dim lstNum As DataRow() = dtInfo.Select("MaTS='FormatNum'")
+            Dim lstNumber As String
+            If lstNum.Length > 0 Then
+                lstNumber = CStr(lstNum(0)("GiaTri"))
+            Else
+                lstNumber = "#,##0.####"
+            End If
+            lstNum = dtInfo.Select("MaTS='FormatDate'")
+            Dim lstDate As String
+            If lstNum.Length > 0 Then
+                lstDate = CStr(lstNum(0)("GiaTri"))
+            Else
+                lstDate = "dd/MM/yyyy"
+            End If
+            o.Add_NewCommand("CapNhatDinhDangLuoi", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            o.Add_MyParametersCommand("@FormatNum", SqlDbType.NVarChar, lstNumber)
+            o.Add_MyParametersCommand("@FormatDate", SqlDbType.NVarChar, lstDate)
+            o.ExecCommand_NoReturn(o.Get_NewCommand())
+            o.CommitTransaction()
+        Catch ex As Exception
+            o.RollBackTransaction()
+            Throw ex
+        End Try
+    End Sub
+
+    Private Sub FormatGrid()
+        Try
+            SetFormatGrid(g, "HeThong.g", o, lg)
+            For i As Integer = 1 To g.Cols.Count - 1
+                If g.Cols(i).Width >= 0 And g.Cols(i).Width < 3 Then
+                    g.Cols(i).Visible = False
+                End If
+            Next
+
+            g.Cols("MaTS").AllowEditing = False
+            g.Cols("TenTS").AllowEditing = False
+            g.Cols("MaTS").Visible = False
+        Catch ex As Exception
+            MsgBox("Không lấy được định dạng lưới." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+        End Try
+    End Sub
+
+    Private Sub LoadData()
+        Try
+            GetData()
+            g.DataSource = dtInfo
+            FormatGrid()
+        Catch ex As Exception
+            Throw ex
+        End Try
+    End Sub
+
+    Private Sub btnThoat_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnThoat.Click
+        Me.Close()
+    End Sub
+
+#End Region
+End Class
