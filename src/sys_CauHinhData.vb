@@ -1,6 +1,6 @@
 Imports sys_Utility.MdConfig
 Imports C1.Win.C1FlexGrid
-Imports System.Data.SqlClient
+Imports SqlConnection = MySqlConnector.MySqlConnection
 Public Class sys_CauHinhData
     ''' <summary>
     ''' Returns an empty string when the required fields are filled, otherwise one line per missing
@@ -64,7 +64,7 @@ Public Class sys_CauHinhData
     Private Shared Function getConfigFilePath() As String
         Dim Path As String
         Path = System.Reflection.Assembly.GetExecutingAssembly.CodeBase
-        Path = Path.Replace("file:///", "")
+        Path = New Uri(Path).LocalPath.Replace("\"c, "/"c)
         Dim Array() As String, ArrayS As String
         Array = Path.Split("/"c)
         Path = Path.Replace(Array(Array.Length - 1), "")
