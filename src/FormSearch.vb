@@ -347,8 +347,8 @@ Public Class FormSearch
                 Else
                     vitri = g.Rows.Fixed
                     If (g.Rows.Count > vitri) Then
-                        Try 'vitri + 1 vì những dòng cố định không có dữ liệu nên sẽ ko ở vị trí row dữ liệu  
-                            g.Row = vitri + 1
+                        Try 'vitri là dòng dữ liệu đầu tiên, ngay sau những dòng cố định
+                            g.Row = vitri
                             g.TopRow = g.Row
                         Catch ex As Exception
                             If g.Rows.Count > g.Rows.Fixed Then

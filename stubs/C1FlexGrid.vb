@@ -154,7 +154,7 @@ Namespace Global.C1.Win.C1FlexGrid
                     CurrentCell = Nothing
                     Exit Property
                 End If
-                Dim first As System.Windows.Forms.DataGridViewColumn = MyBase.Columns.GetFirstColumn(System.Windows.Forms.DataGridViewElementStates.Visible)
+                Dim first = MyBase.Columns.Cast(Of System.Windows.Forms.DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).First()
                 CurrentCell = MyBase.Rows(value - _rows.Fixed).Cells(first.Index)
             End Set
         End Property
