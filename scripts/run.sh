@@ -7,7 +7,7 @@ cd "$(dirname "$0")/.."
 need=()
 command -v mono >/dev/null || need+=(mono-devel)
 command -v mariadbd >/dev/null || [ -x /usr/sbin/mariadbd ] || need+=(mariadb-server)
-command -v xvfb-run >/dev/null || need+=(xvfb)
+command -v Xvfb >/dev/null || need+=(xvfb)
 command -v xauth >/dev/null || need+=(xauth)
 [ -x /usr/sbin/cupsd ] || need+=(cups)
 if ((${#need[@]})); then
@@ -41,14 +41,24 @@ if ! lpstat -r 2>/dev/null | grep -q 'is running'; then
 fi
 lpstat -p FilePrinter >/dev/null 2>&1 || lpadmin -p FilePrinter -E -v "file://$PWD/.printed"
 
+# A display of its own: Xvfb names the free display it took once it is ready
+xserver() {
+  exec {fd}< <(exec Xvfb -displayfd 1 -screen 0 1280x1024x24 -nolisten tcp 2>/dev/null)
+  xpid=$!
+  trap 'kill $xpid 2>/dev/null' EXIT
+  read -r -u "$fd" n
+  export DISPLAY=:$n
+}
+
 export MONO_IOMAP=all
 case "${1:-}" in
   test)
     dotnet build tests/sysUtility.Tests.vbproj -v q -nologo
-    xvfb-run -a dotnet test tests/sysUtility.Tests.vbproj --no-build -nologo ;;
+    xserver
+    dotnet test tests/sysUtility.Tests.vbproj --no-build -nologo ;;
   start)
     dotnet build src/sysUtility.vbproj -v q -nologo
-    if [ -n "${DISPLAY:-}" ]; then mono src/bin/Debug/net48/sysUtility.exe
-    else xvfb-run -a mono src/bin/Debug/net48/sysUtility.exe; fi ;;
+    [ -n "${DISPLAY:-}" ] || xserver
+    mono src/bin/Debug/net48/sysUtility.exe ;;
   *) echo "usage: bash scripts/run.sh test|start"; exit 2 ;;
 esac

@@ -209,7 +209,8 @@ Namespace Global.sg_Controls
     Public Class sg_CheckBox
         Inherits myBaseCtr
 
-        Private ReadOnly chk As New CheckBox
+        ' Tagged "N", so that sys_Utility's walks through a panel's controls leave the inner box out.
+        Private ReadOnly chk As New CheckBox With {.Name = "chkInner", .Tag = "N"}
 
         Public Sub New()
             chk.Dock = DockStyle.Fill
