@@ -175,6 +175,14 @@ Namespace Global.C1.Win.C1FlexGrid
             If _table IsNot Nothing Then BindingContext(_table).EndCurrentEdit()
         End Sub
 
+        ''' <summary>A DoubleClick handler may close the form; the grid then has nothing left to do.</summary>
+        Protected Overrides Sub OnDoubleClick(ByVal e As EventArgs)
+            Try
+                MyBase.OnDoubleClick(e)
+            Catch ex As ObjectDisposedException When IsDisposed
+            End Try
+        End Sub
+
         Protected Overrides Sub OnColumnWidthChanged(ByVal e As System.Windows.Forms.DataGridViewColumnEventArgs)
             MyBase.OnColumnWidthChanged(e)
             For Each c As Column In _cols.List

@@ -102,7 +102,7 @@ Public Class SearchTests
     End Sub
 
     <Fact>
-    Public Sub Search_EnterSelectsAndCloses_UnlessCtrlMTurnedMultiSelectOn_EscClosesWithAaFormClose()
+    Public Sub Search_EnterOrADoubleClickSelectsAndCloses_UnlessCtrlMTurnedMultiSelectOn_EscClosesWithAaFormClose()
         Run(Sub()
                 Dim sf As New FormSearch
                 Dim chosen As New List(Of String), closed As Boolean
@@ -117,7 +117,8 @@ Public Class SearchTests
                 Assert.True(sf.Visible)
                 Press(sf, Keys.Control Or Keys.M)
                 box.Text = "A100"
-                Press(box, Keys.Enter)
+                Dim g = Find(Of sg_Controls.sg_Grid)(sf, "g")
+                g.GetType().GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {EventArgs.Empty})
                 Assert.Equal({"B1+", "A100"}, chosen)
                 Assert.False(closed)
                 Assert.True(sf.IsDisposed)
