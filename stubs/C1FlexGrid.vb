@@ -17,7 +17,7 @@ Namespace Global.C1.Win.C1FlexGrid
     Public Class C1FlexGrid
         Inherits System.Windows.Forms.DataGridView
 
-        Private _cols As New ColumnCollection(Me)
+        Private _cols As New ColumnCollection
         Private _rows As New RowCollection(Me)
         Private _table As DataTable
         Private _sortingOff As Boolean
@@ -197,12 +197,7 @@ Namespace Global.C1.Win.C1FlexGrid
     End Class
 
     Public Class ColumnCollection
-        Private ReadOnly _grid As C1FlexGrid
         Friend ReadOnly List As New List(Of Column)
-
-        Friend Sub New(ByVal grid As C1FlexGrid)
-            _grid = grid
-        End Sub
 
         Public ReadOnly Property Count As Integer
             Get
