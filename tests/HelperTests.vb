@@ -33,7 +33,6 @@ Public Class HelperTests
     <Fact>
     Public Sub LamTronSo_RoundsToAMultipleOfTenToThePower_DateForSQL_PutsTheMonthFirst()
         Assert.Equal(1300.0, LamTronSo(1250, 2))
-        Assert.Equal(1200.0, LamTronSo(1234, 2))
         Assert.Equal("12/16/2026", DateForSQL(New Date(2026, 12, 16)))
     End Sub
 

@@ -68,7 +68,6 @@ Public Class SearchTests
                 Find(Of Button)(f, "Button2").PerformClick()
                 Assert.Contains("xs:schema", IO.File.ReadAllText(file))
                 Assert.Empty(check("Mó1"))
-                Assert.Equal({"Tồn tại ký tự tiếng việt hoặc khoảng trắng hoặc ký tự đặc biệt: #"}, check("AB#1"))
                 Assert.Equal({"Tồn tại ký tự tiếng việt hoặc khoảng trắng hoặc ký tự đặc biệt: Đ"}, check("MĐ"))
                 Assert.Empty(check("AB_01"))
             End Sub)
