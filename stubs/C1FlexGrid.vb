@@ -26,7 +26,7 @@ Namespace Global.C1.Win.C1FlexGrid
             AllowUserToAddRows = False
             AllowUserToDeleteRows = False
             AutoGenerateColumns = False
-            _cols.List.Add(New Column(Me, Nothing, Nothing))
+            _cols.List.Add(New Column(Me, Nothing))
         End Sub
 
         Public Property ColumnInfo As String
@@ -60,10 +60,7 @@ Namespace Global.C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property AllowEditing As Boolean
-            Get
-                Return Not [ReadOnly]
-            End Get
+        Public WriteOnly Property AllowEditing As Boolean
             Set(ByVal value As Boolean)
                 [ReadOnly] = Not value
             End Set
@@ -106,7 +103,7 @@ Namespace Global.C1.Win.C1FlexGrid
                     gc.MinimumWidth = 2
                     If _sortingOff Then gc.SortMode = System.Windows.Forms.DataGridViewColumnSortMode.NotSortable
                     MyBase.Columns.Add(gc)
-                    _cols.List.Add(New Column(Me, gc, dc.DataType))
+                    _cols.List.Add(New Column(Me, gc))
                 Next
                 MyBase.DataSource = _table
             End Set
@@ -116,17 +113,14 @@ Namespace Global.C1.Win.C1FlexGrid
             Return CType(MyBase.Rows(row - _rows.Fixed).DataBoundItem, DataRowView)
         End Function
 
-        ''' <summary>A cell: row 0 holds the captions, column 0 the row headers.</summary>
+        ''' <summary>A cell of a data row; column 0 holds the row headers.</summary>
         Default Public Overloads Property Item(ByVal row As Integer, ByVal col As Integer) As Object
             Get
-                If row < _rows.Fixed Then Return _cols(col).Caption
                 If col = 0 Then Return MyBase.Rows(row - _rows.Fixed).HeaderCell.Value
                 Return RowView(row)(_cols(col).Name)
             End Get
             Set(ByVal value As Object)
-                If row < _rows.Fixed Then
-                    _cols(col).Caption = CStr(value)
-                ElseIf col = 0 Then
+                If col = 0 Then
                     MyBase.Rows(row - _rows.Fixed).HeaderCell.Value = CStr(value)
                 Else
                     RowView(row).Row(_cols(col).Name) = value
@@ -159,10 +153,7 @@ Namespace Global.C1.Win.C1FlexGrid
             End Set
         End Property
 
-        Public Property TopRow As Integer
-            Get
-                Return FirstDisplayedScrollingRowIndex + _rows.Fixed
-            End Get
+        Public WriteOnly Property TopRow As Integer
             Set(ByVal value As Integer)
                 If value >= _rows.Fixed AndAlso value < _rows.Count Then FirstDisplayedScrollingRowIndex = value - _rows.Fixed
             End Set
@@ -270,15 +261,13 @@ Namespace Global.C1.Win.C1FlexGrid
     Public Class Column
         Private ReadOnly _grid As C1FlexGrid
         Friend ReadOnly GridColumn As System.Windows.Forms.DataGridViewColumn
-        Private ReadOnly _type As Type
         Private _width As Integer = -1
         Private _settingWidth As Boolean
         Private _caption As String = ""
 
-        Friend Sub New(ByVal grid As C1FlexGrid, ByVal gridColumn As System.Windows.Forms.DataGridViewColumn, ByVal type As Type)
+        Friend Sub New(ByVal grid As C1FlexGrid, ByVal gridColumn As System.Windows.Forms.DataGridViewColumn)
             _grid = grid
             Me.GridColumn = gridColumn
-            _type = type
         End Sub
 
         Public ReadOnly Property Name As String
@@ -294,9 +283,11 @@ Namespace Global.C1.Win.C1FlexGrid
             End Get
         End Property
 
+        ''' <summary>The type of the table's column; none for column 0.</summary>
         Public ReadOnly Property DataType As Type
             Get
-                Return _type
+                If GridColumn Is Nothing Then Return Nothing
+                Return GridColumn.ValueType
             End Get
         End Property
 

@@ -128,49 +128,18 @@ Namespace Global.sg_Controls
             End Set
         End Property
 
-        Public Property aaForeColor As Drawing.Color
-            Get
-                Return txt.ForeColor
-            End Get
-            Set(ByVal value As Drawing.Color)
-                txt.ForeColor = value
-            End Set
-        End Property
-
-        Public Property aaReadOnly As Boolean
-            Get
-                Return txt.ReadOnly
-            End Get
-            Set(ByVal value As Boolean)
-                txt.ReadOnly = value
-            End Set
-        End Property
-
-        Public Property aaMultiline As Boolean
-            Get
-                Return txt.Multiline
-            End Get
-            Set(ByVal value As Boolean)
-                txt.Multiline = value
-            End Set
-        End Property
-
-        Public Property aaTextAlign As HorizontalAlignment
-            Get
-                Return txt.TextAlign
-            End Get
-            Set(ByVal value As HorizontalAlignment)
-                txt.TextAlign = value
-            End Set
-        End Property
-
         ''' <summary>All the text is selected when the box gets the focus.</summary>
         Public Property aaSelectAllFocus As Boolean
         ''' <summary>Enter moves to the next control.</summary>
         Public Property aaAcceptNextControl As Boolean
         ''' <summary>Only digits can be typed.</summary>
         Public Property aaOnlyNumber As Boolean
+        ' Set by src/ only to their neutral values; aaCustomFormat applies only with aaFormatThousands.
         Public Property aaBorderLine As Boolean
+        Public Property aaTextAlign As HorizontalAlignment
+        Public Property aaMultiline As Boolean
+        Public Property aaReadOnly As Boolean
+        Public Property aaForeColor As Drawing.Color
         Public Property aaCustomFormat As String
         Public Property aaFormatThousands As Boolean
         Public Property aaDecimalPoint As Boolean
