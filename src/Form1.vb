@@ -37,6 +37,8 @@ Public Class Form1
             strSearch = strSearch.Replace("%", "*")
             ' Doubled quotes keep the typed text inside the quoted RowFilter literal.
             strSearch = strSearch.Replace("'", "''")
+            ' "[" opens a character set in a LIKE pattern; "[[]" matches it as typed.
+            strSearch = strSearch.Replace("[", "[[]")
             'Lấy ra mảng chuỗi tìm kiếm
             ArrChuoiTimKiem = strSearch.Split("*"c)
             'Lấy ra mảng Cột sẽ tìm

@@ -99,7 +99,8 @@ Public Class FormSearch
                 For I = 0 To ArrColSearch.Length - 1
                     strSQL += "(" & ArrColSearch(I) & " like "
                     For J = 0 To ArrChuoiTimKiem.Length - 1
-                        strSQL += "'%" & ArrChuoiTimKiem(J) & "%' and " & ArrColSearch(I) & " like "
+                        ' "[" opens a character set in a LIKE pattern; "[[]" matches it as typed.
+                        strSQL += "'%" & ArrChuoiTimKiem(J).Replace("[", "[[]") & "%' and " & ArrColSearch(I) & " like "
                     Next
                     ' Trims the trailing " and <col> like " (11 + column length characters) but
                     ' keeps one space. For column Ma and text "ab*cd" this leaves "(Ma like '%ab%'
@@ -177,7 +178,9 @@ Public Class FormSearch
                 Dim dr As DataRow()
                 dr = dtItem.Select(strSQL)
                 If (dr.Length > 0) Then
-                    vitri = dtItem.Rows.IndexOf(dr(0))
+                    ' The view now holds only the exact matches, so the first one is the first
+                    ' data row below the fixed rows.
+                    vitri = g.Rows.Fixed
                     If (vitri < 0) Then vitri = 0
                     If (vitri = g.Rows.Count) Then vitri = g.Rows.Count - 1
                     If (g.Rows.Count > vitri) Then

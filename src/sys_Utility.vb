@@ -751,7 +751,7 @@ Public Class sys_Utility
         Dim mStream As MemoryStream = New MemoryStream()
         Dim byData As Byte() = Nothing
         Try
-            If Not IsDBNull(img) Then
+            If img IsNot Nothing Then
                 ' The image is always stored as BMP, whatever format it was loaded from.
                 img.Save(mStream, System.Drawing.Imaging.ImageFormat.Bmp)
                 ' GetBuffer returns the stream's whole internal array, which can be longer than
@@ -766,13 +766,16 @@ Public Class sys_Utility
         Return byData
     End Function
     Public Shared Function ConvertByteToImage(ByVal imgData As Byte()) As Image
-        If Not IsDBNull(imgData) Then
+        If imgData IsNot Nothing Then
             Dim mStream As MemoryStream = New MemoryStream(imgData, 0, imgData.Length)
             Try
                 Using mStream
                     mStream.Write(imgData, 0, imgData.Length)
-                    ' The second argument turns on the image's embedded colour management.
-                    Return Image.FromStream(mStream, True)
+                    ' The second argument turns on the image's embedded colour management. An image
+                    ' read from a stream needs that stream for its whole life, so a copy is returned.
+                    Using img As Image = Image.FromStream(mStream, True)
+                        Return New Bitmap(img)
+                    End Using
                 End Using
             Catch ex As Exception
                 Throw ex
@@ -817,9 +820,10 @@ Public Class sys_Utility
                 dr.Item("GridViewName") = GridName
                 dr.Item("ColName") = g.Cols(iCol).Name
                 dr.Item("TenViet") = g.Cols(iCol).Caption
-                ' Both caption columns get the grid's current caption. Saving therefore replaces
-                ' any separate English caption stored before with the text the grid shows now.
-                dr.Item("TenAnh") = g.Cols(iCol).Caption
+                ' TenViet takes the grid's caption. TenAnh keeps the English caption stored for the
+                ' column before, and only a column with no stored row gets the grid's caption there.
+                Dim drOld() As DataRow = Table_Format.Select("ColName = '" & Replace(g.Cols(iCol).Name, "'", "''") & "'")
+                dr.Item("TenAnh") = If(drOld.Length > 0, drOld(0).Item("TenAnh"), g.Cols(iCol).Caption)
                 dr.Item("ColSize") = g.Cols(iCol).Width
                 dr.Item("Visible") = g.Cols(iCol).Visible
                 dr.Item("AllowEdit") = g.Cols(iCol).AllowEditing
@@ -890,7 +894,8 @@ Public Class sys_Utility
                 dr.Item("GridViewName") = GridName
                 dr.Item("ColName") = g.Cols(iCol).Name
                 dr.Item("TenViet") = g.Cols(iCol).Caption
-                dr.Item("TenAnh") = g.Cols(iCol).Caption
+                Dim drOld() As DataRow = Table_Format.Select("ColName = '" & Replace(g.Cols(iCol).Name, "'", "''") & "'")
+                dr.Item("TenAnh") = If(drOld.Length > 0, drOld(0).Item("TenAnh"), g.Cols(iCol).Caption)
                 dr.Item("ColSize") = g.Cols(iCol).Width
                 dr.Item("Visible") = g.Cols(iCol).Visible
                 dr.Item("AllowEdit") = g.Cols(iCol).AllowEditing
@@ -1029,8 +1034,8 @@ Public Class sys_Utility
         Try
             Dim flag As Boolean = False
             For r As Integer = 0 To dt.Rows.Count - 1
-                ' Deleted rows are not skipped here, and reading their Item throws.
-                If dt.Rows(r).Item(ColIndex).ToString.ToLower = strID.ToLower Then
+                ' Deleted rows are skipped: their Item can't be read.
+                If dt.Rows(r).RowState <> DataRowState.Deleted AndAlso dt.Rows(r).Item(ColIndex).ToString.ToLower = strID.ToLower Then
                     flag = True
                     Exit For
                 End If
@@ -1044,7 +1049,7 @@ Public Class sys_Utility
         Try
             Dim flag As Boolean = False
             For r As Integer = 0 To dt.Rows.Count - 1
-                If dt.Rows(r).Item(ColName).ToString.ToLower = strID.ToLower Then
+                If dt.Rows(r).RowState <> DataRowState.Deleted AndAlso dt.Rows(r).Item(ColName).ToString.ToLower = strID.ToLower Then
                     flag = True
                     Exit For
                 End If
@@ -1309,7 +1314,7 @@ Public Class sys_Utility
     Private TotalForm As Integer = 1
     ''' <summary>
     ''' Forms are matched by Name. While any open form has the same Name, the form passed in is not
-    ''' shown, and the call returns before it is added to myForm.
+    ''' shown, and the call returns True before it is added to myForm.
     ''' </summary>
     Public Function aaFormIsLoad(ByVal Form As Form) As Boolean
         Dim flag As Boolean = False
@@ -1318,13 +1323,13 @@ Public Class sys_Utility
             If Form.Name = arr_f(j).Name Then
                 flag = True
                 For i As Integer = 1 To TotalForm
-                    If Form.Name = myForm(j).Name Then
-                        myForm(j).Activate()
-                        myForm(j).WindowState = FormWindowState.Normal
-                        Exit Function
+                    If myForm(i) Is arr_f(j) Then
+                        myForm(i).Activate()
+                        myForm(i).WindowState = FormWindowState.Normal
+                        Return flag
                     End If
                 Next
-                Exit Function
+                Return flag
             End If
         Next
         TotalForm = arr_f.Count

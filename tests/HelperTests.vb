@@ -58,6 +58,11 @@ Public Class HelperTests
         Assert.True(KiemTraTrungMa(dt, 0, "ab"))
         Assert.True(KiemTraTrungMa(dt, "Ma", ""))
         Assert.False(KiemTraTrungMa(dt, "Ma", "A"))
+        ' A deleted row that is not saved yet holds no code.
+        dt.AcceptChanges()
+        dt.Rows(0).Delete()
+        Assert.False(KiemTraTrungMa(dt, 0, "ab"))
+        Assert.False(KiemTraTrungMa(dt, "Ma", "ab"))
         Assert.True(KiemTraKyTuTrongChuoi("n", "aNb"))
         Assert.False(KiemTraKyTuTrongChuoi("n", "ab"))
         Assert.False(KiemTraKyTuTrongChuoi("n", Nothing))
@@ -158,14 +163,29 @@ Public Class HelperTests
     <Fact>
     Public Sub AaFormIsLoad_ShowsAFormOnce_AndBringsItBack()
         Run(Sub()
+                Dim main As New Utility_tool
+                main.Show()
                 Dim util As New sys_Utility.sys_Utility
                 Dim first As New CF00_BaoTriHeThong
-                util.aaFormIsLoad(first)
+                Assert.False(util.aaFormIsLoad(first))
                 Assert.True(first.Visible)
                 first.WindowState = FormWindowState.Minimized
                 Dim second As New CF00_BaoTriHeThong
-                util.aaFormIsLoad(second)
+                Assert.True(util.aaFormIsLoad(second))
                 Assert.False(second.Visible)
+                Assert.Equal(FormWindowState.Normal, first.WindowState)
+                first.Close()
+
+                ' The search popup opens without it, so the form opened next stands at another
+                ' position among the open forms once the popup is closed.
+                Find(Of Button)(main, "btnHangHoa").PerformClick()
+                Find(Of Button)(OpenForm(Of Form1)(), "Button1").PerformClick()
+                Find(Of Button)(main, "btnBaoTri").PerformClick()
+                OpenForm(Of FormSearch)().Close()
+                first = OpenForm(Of CF00_BaoTriHeThong)()
+                first.WindowState = FormWindowState.Minimized
+                Find(Of Button)(main, "btnBaoTri").PerformClick()
+                Assert.Single(Application.OpenForms.OfType(Of CF00_BaoTriHeThong)())
                 Assert.Equal(FormWindowState.Normal, first.WindowState)
             End Sub)
     End Sub

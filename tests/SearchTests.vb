@@ -86,6 +86,8 @@ Public Class SearchTests
                 Assert.Equal({100, 250, 150}, {g.Cols(1).Width, g.Cols(2).Width, g.Cols(3).Width})
                 Assert.Equal("#,##0.00", g.Cols(3).Format)
                 Dim box = SearchBox(sf)
+                box.Text = "1["
+                Assert.Equal(1, g.Rows.Count)
                 box.Text = "a1"
                 Assert.Equal(3, g.Rows.Count)
                 Assert.Equal(1, g.Row)
