@@ -84,7 +84,7 @@ Public Class FormSearch
             End If
             ' Search columns may be separated by "," or "|".
             strfindcol = strfindcol.Replace(",", "|")
-            ArrColSearch = strfindcol.Split(CType("|", Char))
+            ArrColSearch = strfindcol.Split("|"c)
             Dim strtxtSearchText As String = txtSearchText
             strtxtSearchText = strtxtSearchText.Replace("%", "*")
             ' Doubles single quotes so the text stays one literal inside the RowFilter/Select
@@ -92,7 +92,7 @@ Public Class FormSearch
             strtxtSearchText = strtxtSearchText.Replace("'", "''")
             ' Both "%" and "*" split the text into terms. Every term must occur in the same column
             ' (AND), and any column may match (OR). Empty text gives one empty term, like '%%'.
-            ArrChuoiTimKiem = strtxtSearchText.Split(CType("*", Char))
+            ArrChuoiTimKiem = strtxtSearchText.Split("*"c)
             strSQL = ""
             Dim I, J As Integer
             If Type = 0 Then
@@ -134,11 +134,11 @@ Public Class FormSearch
                 Return ""
             End If
             strfindcol = strfindcol.Replace(",", "|")
-            ArrColSearch = strfindcol.Split(CType("|", Char))
+            ArrColSearch = strfindcol.Split("|"c)
             Dim strtxtSearchText As String = txtSearchText
             strtxtSearchText = strtxtSearchText.Replace("%", "*")
             strtxtSearchText = strtxtSearchText.Replace("'", "''")
-            ArrChuoiTimKiem = strtxtSearchText.Split(CType("*", Char))
+            ArrChuoiTimKiem = strtxtSearchText.Split("*"c)
             StrFind = ""
             Dim I As Integer
             For I = 0 To ArrColSearch.Length - 1
@@ -232,7 +232,7 @@ Public Class FormSearch
             End If
             ' Every width must be an integer string. An empty or non-numeric entry makes CInt
             ' throw.
-            arrWidth = strColWidth.Split(CType("|", Char))
+            arrWidth = strColWidth.Split("|"c)
             lenthwidth = 0
             For I = 0 To arrWidth.Length - 1
                 lenthwidth += CInt(arrWidth(I))
@@ -246,7 +246,7 @@ Public Class FormSearch
             g.AllowEditing = False
             g.AllowSorting = AllowSortingEnum.None
             If (strColCaption.Trim.Length > 0) Then
-                Arrcap = strColCaption.Split(CType("|", Char))
+                Arrcap = strColCaption.Split("|"c)
                 g.Cols(0).Width = 40
                 For I = g.Cols.Fixed To g.Cols.Count - 1
                     ' Caption and width index I - 1 because grid column 0 is fixed. There must be

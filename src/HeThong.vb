@@ -20,9 +20,9 @@ Public Class HeThong
         Try
             g.aaDeleteRowNull()
             SaveData()
-            MsgBox("Lưu thành công!", MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+            MsgBox("Lưu thành công!", MsgBoxStyle.OkOnly, "Thông Báo")
         Catch ex As Exception
-            MsgBox("Lưu thất bại!" + vbCrLf + ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+            MsgBox("Lưu thất bại!" + vbCrLf + ex.Message, MsgBoxStyle.OkOnly, "Thông Báo")
         End Try
     End Sub
 
@@ -37,7 +37,7 @@ Public Class HeThong
             Dim sSql As String = "select * from S00T_HeThong where Field1='1'"
             dtInfo = o.ExecQuery_ReturnTable(sSql)
         Catch ex As Exception
-            MsgBox("Không lấy được dữ liệu." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+            MsgBox("Không lấy được dữ liệu." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "Thông Báo")
             Throw ex
         End Try
     End Sub
@@ -85,7 +85,7 @@ Public Class HeThong
             g.Cols("TenTS").AllowEditing = False
             g.Cols("MaTS").Visible = False
         Catch ex As Exception
-            MsgBox("Không lấy được định dạng lưới." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly + MsgBoxStyle.OkOnly, "Thông Báo")
+            MsgBox("Không lấy được định dạng lưới." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "Thông Báo")
         End Try
     End Sub
 

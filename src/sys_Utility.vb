@@ -62,9 +62,7 @@ Public Class sys_Utility
     End Function
     Public Shared Function Sum_Col(ByVal g As System.Windows.Forms.DataGridView, ByVal ColumnIndex As Integer) As Double
         Dim mSum As Double = 0.0
-        ' The row count is turned into a string and converted back by the subtraction, so the loop
-        ' covers rows 0 to RowCount - 1.
-        For r As Integer = 0 To g.RowCount.ToString - 1
+        For r As Integer = 0 To g.RowCount - 1
             ' Cells whose value is not numeric, including empty ones, add nothing.
             If IsNumeric(g.Rows(r).Cells(ColumnIndex).Value) Then mSum += g.Rows(r).Cells(ColumnIndex).Value
         Next
@@ -72,7 +70,7 @@ Public Class sys_Utility
     End Function
     Public Shared Function Sum_Col(ByVal g As System.Windows.Forms.DataGridView, ByVal ColName As String) As Double
         Dim mSum As Double = 0.0
-        For r As Integer = 0 To g.RowCount.ToString - 1
+        For r As Integer = 0 To g.RowCount - 1
             If IsNumeric(g.Rows(r).Cells(ColName).Value) Then mSum += g.Rows(r).Cells(ColName).Value
         Next
         Return mSum
@@ -107,7 +105,7 @@ Public Class sys_Utility
         Dim arrNum() As String = New String(9) {"Không", "Một", "Hai", "Ba", "Bốn", "Năm", "Sáu", "Bảy", "Tám", "Chín"}
 
         'Chuyen so thanh chuoi
-        Dim strMoney As String = "" & num.ToString
+        Dim strMoney As String = num.ToString
         'Neu so co qua 12 chu so thi khong xu ly  
         If strMoney.Length > 12 Then Return ""
         ' Numbers with more than 12 digits return an empty string before this point. A ULong can
