@@ -9,7 +9,6 @@ Public Class Form1
         sf = New FormSearch
         Dim dt As DataTable
         With New sys_ConData.sys_ConData
-            dt = New DataTable
             dt = .ExecQuery_ReturnTable("Select Code = MaHang, Name = TenHang_V from S00T_HangHoa")
         End With
         ' The grid gets an empty table with the same columns and the full list goes to the search

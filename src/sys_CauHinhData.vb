@@ -65,11 +65,10 @@ Public Class sys_CauHinhData
         Dim Path As String
         Path = System.Reflection.Assembly.GetExecutingAssembly.CodeBase
         Path = New Uri(Path).LocalPath.Replace("\"c, "/"c)
-        Dim Array() As String, ArrayS As String
+        Dim Array() As String
         Array = Path.Split("/"c)
         Path = Path.Replace(Array(Array.Length - 1), "")
-        ArrayS = "Setting.config"
-        Path = Path + ArrayS
+        Path = Path + "Setting.config"
         Return Path
     End Function
     ''' <summary>

@@ -791,13 +791,13 @@ Public Class sys_Utility
     Public Shared Sub SaveFormatGrid(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal GridName As String)
         Dim objdata As New sys_ConData.sys_ConData
         Try
-            Dim Table_Format As New DataTable
+            Dim Table_Format As DataTable
             objdata.Add_NewCommand("Select * from SystemGridView_ where GridViewName = '" & Replace(GridName, "'", "''") & "'", sys_ConData.sys_ConData.cmdType.Text)
             Table_Format = objdata.ExecCommand_ReturnTable(objdata.Get_NewCommand)
             ' A grid with no columns returns here. Nothing is deleted or saved and no message is
             ' shown.
             If g.Cols.Count < 1 Then Exit Sub
-            Dim tmpDt As New DataTable
+            Dim tmpDt As DataTable
             Dim dr As DataRow
             ' The selected rows are only used for the table's columns. Copy and then Rows.Clear
             ' leave an empty table with the SystemGridView_ schema to fill from the grid.
@@ -869,12 +869,12 @@ Public Class sys_Utility
     ''' </summary>
     Public Shared Sub SaveFormatGrid(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal GridName As String, ByVal obj As sys_ConData.sys_ConData)
         Try
-            Dim Table_Format As New DataTable
+            Dim Table_Format As DataTable
             obj.Add_NewCommand("Select * from SystemGridView_ where GridViewName = '" & Replace(GridName, "'", "''") & "'", sys_ConData.sys_ConData.cmdType.Text)
             Table_Format = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
 
             If g.Cols.Count < 1 Then Exit Sub
-            Dim tmpDt As New DataTable
+            Dim tmpDt As DataTable
             Dim dr As DataRow
             ' The query result is used only as an empty template with the SystemGridView_ columns.
             tmpDt = Table_Format.Copy
@@ -933,7 +933,7 @@ Public Class sys_Utility
     Public Shared Sub SetFormatGrid(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal GridName As String, Optional ByVal lang As String = "v")
         Dim objdata As New sys_ConData.sys_ConData
         Try
-            Dim Table_Format As New DataTable
+            Dim Table_Format As DataTable
             Dim strSelect As String = "Select * from SystemGridView_ where GridViewName='" & Replace(GridName, "'", "''") & "' order by DisplayIndex"
             objdata.Add_NewCommand(strSelect, sys_ConData.sys_ConData.cmdType.Text)
             Table_Format = objdata.ExecCommand_ReturnTable(objdata.Get_NewCommand)
@@ -974,7 +974,7 @@ Public Class sys_Utility
     ''' </summary>
     Public Shared Sub SetFormatGrid(ByVal g As C1.Win.C1FlexGrid.C1FlexGrid, ByVal GridName As String, ByVal obj As sys_ConData.sys_ConData, Optional ByVal lang As String = "v")
         Try
-            Dim Table_Format As New DataTable
+            Dim Table_Format As DataTable
             Dim strSelect As String = "Select * from SystemGridView_ where GridViewName='" & Replace(GridName, "'", "''") & "' order by DisplayIndex"
             obj.Add_NewCommand(strSelect, sys_ConData.sys_ConData.cmdType.Text)
             Table_Format = obj.ExecCommand_ReturnTable(obj.Get_NewCommand)
@@ -1378,14 +1378,12 @@ Public Class sys_Utility
     ''' <returns> Kết quả </returns>
     Public Shared Function LamTronSo(ByVal Number As Double, ByVal SoKySo As Integer) As Double
         Try
-            Dim _Result As Double = 0
             ' The value is rounded to a whole multiple of 10 ^ SoKySo, not to SoKySo decimal
             ' places. For example, Number = 1250 and SoKySo = 2 give 12.5 + 0.1 = 12.6, which
             ' rounds to 13, so the result is 1300. Number = 1234 with the same SoKySo gives 12.44,
             ' which rounds to 12, so the result is 1200. The added 0.1 moves a quotient ending in
             ' .4 or more into the next whole number.
-            _Result = (Math.Round((Number / (10 ^ SoKySo) + 0.1), 0)) * (10 ^ SoKySo)
-            Return _Result
+            Return (Math.Round((Number / (10 ^ SoKySo) + 0.1), 0)) * (10 ^ SoKySo)
         Catch ex As Exception
             Throw ex
         End Try
