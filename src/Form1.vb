@@ -26,7 +26,7 @@ Public Class Form1
     ''' Rebuilds the row filter on each keystroke. '*' or '%' splits the text into terms that must
     ''' all appear in one column, and any column may match.
     ''' </summary>
-    Private Sub Sg_TextBox1_aaTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt.aaTextChanged
+    Private Sub txt_aaTextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txt.aaTextChanged
         ' The table is set only after Load or Button1 has run.
         If dtItem Is Nothing Then Exit Sub
         Try

@@ -3,7 +3,7 @@ Public Class FormSearch
 
     Private obj As sys_ConData.sys_ConData
 
-    Private dtItem, dtItem1 As DataTable
+    Private dtItem, dtView As DataTable
     Private drItem As DataRow
     Private strColCaption As String
     Private strColWidth As String
@@ -18,7 +18,7 @@ Public Class FormSearch
     Private ItemChoose As ArrayList
 
     Private strFilter As String
-    Private strSQL, strSQL2 As String
+    Private strSQL, strLastSQL As String
     Private strFindCol As String
 
     Private strFormatDate As String
@@ -33,7 +33,7 @@ Public Class FormSearch
         ItemChoose = New ArrayList
         strFilter = ""
         strSQL = ""
-        strSQL2 = ""
+        strLastSQL = ""
         strFindCol = ""
         strFormatDate = "dd/MM/yyyy"
         strFormatNumber = "#,##0.##"
@@ -60,7 +60,7 @@ Public Class FormSearch
             strTitle = strTitle_
             strFilter = strFilter_
             strFindCol = strFindCol_
-            ' Builds the empty-text LIKE filter so strSQL2 has a base before the first keystroke.
+            ' Builds the empty-text LIKE filter so strLastSQL has a base before the first keystroke.
             SetStringSearch("", strFindCol, 0)
             strFormatDate = FormatDate
             strFormatNumber = FormatNumber
@@ -117,7 +117,7 @@ Public Class FormSearch
                 ' Cutting 3 of " or " leaves a trailing space, which the filter accepts.
                 strSQL = strSQL.Substring(0, strSQL.Length - 3)
             End If
-            strSQL2 = strSQL
+            strLastSQL = strSQL
         Catch ex As Exception
             Throw ex
         End Try
@@ -223,7 +223,7 @@ Public Class FormSearch
         End Try
     End Sub
     Private Sub formatgrid()
-        Dim lenthwidth As Integer
+        Dim totalWidth As Integer
         Dim Arrcap(), arrWidth() As String
         Dim I As Integer
         Try
@@ -233,14 +233,14 @@ Public Class FormSearch
             ' Every width must be an integer string. An empty or non-numeric entry makes CInt
             ' throw.
             arrWidth = strColWidth.Split("|"c)
-            lenthwidth = 0
+            totalWidth = 0
             For I = 0 To arrWidth.Length - 1
-                lenthwidth += CInt(arrWidth(I))
+                totalWidth += CInt(arrWidth(I))
             Next
             ' Widens the form only for wide layouts. For widths "100|200|250" the sum is 550, so
             ' the form becomes 650 wide.
-            If (lenthwidth > 470) Then
-                Me.Width = lenthwidth + 100
+            If (totalWidth > 470) Then
+                Me.Width = totalWidth + 100
             End If
             Me.StartPosition = FormStartPosition.CenterScreen
             g.AllowEditing = False
@@ -313,9 +313,9 @@ Public Class FormSearch
             If (strSQL Is Nothing) Then
                 Exit Sub
             End If
-            ' strSQL2 holds the last filter that was built. If strFindCol is empty,
+            ' strLastSQL holds the last filter that was built. If strFindCol is empty,
             ' SetStringSearch exits early and this filter is what gets reapplied.
-            strSQL = strSQL2
+            strSQL = strLastSQL
             If dtItem IsNot Nothing Then
                 SetStringSearch(txtSearch.aaText, strFindCol, 0)
             End If
@@ -325,16 +325,16 @@ Public Class FormSearch
                 g.Redraw = True
                 ' Snapshot in view order, so a row index here plus the one fixed row gives the
                 ' grid row.
-                dtItem1 = dtItem.DefaultView.ToTable
+                dtView = dtItem.DefaultView.ToTable
                 Dim dr As DataRow()
-                dr = dtItem1.Select(GetStrFind(txtSearch.aaText, strFindCol))
+                dr = dtView.Select(GetStrFind(txtSearch.aaText, strFindCol))
 
                 ' Jumps to a row only when exactly one visible row equals the text. Otherwise it
                 ' goes to the first data row.
                 If (dr.Length > 0 And dr.Length = 1) Then
-                    vitri = dtItem1.Rows.IndexOf(dr(0))
+                    vitri = dtView.Rows.IndexOf(dr(0))
                     If (vitri < 0) Then vitri = 0
-                    If (vitri = dtItem1.Rows.Count) Then vitri = dtItem1.Rows.Count - 1
+                    If (vitri = dtView.Rows.Count) Then vitri = dtView.Rows.Count - 1
                     If (g.Rows.Count > vitri) Then
                         Try
                             g.Row = vitri + 1

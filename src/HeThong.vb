@@ -1,11 +1,11 @@
 Public Class HeThong
     Private dtInfo As DataTable
-    Private o As sys_ConData.sys_ConData
+    Private obj As sys_ConData.sys_ConData
     Public lg As String = "v"
     Private strUser As String = ""
     Public Sub New()
         InitializeComponent()
-        o = New sys_ConData.sys_ConData
+        obj = New sys_ConData.sys_ConData
         lg = "v"
     End Sub
     Private Sub HeThong_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
@@ -16,7 +16,7 @@ Public Class HeThong
         End Try
     End Sub
 
-    Private Sub btnF4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLuu.Click
+    Private Sub btnLuu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLuu.Click
         Try
             g.aaDeleteRowNull()
             SaveData()
@@ -35,7 +35,7 @@ Public Class HeThong
     Private Sub GetData()
         Try
             Dim sSql As String = "select * from S00T_HeThong where Field1='1'"
-            dtInfo = o.ExecQuery_ReturnTable(sSql)
+            dtInfo = obj.ExecQuery_ReturnTable(sSql)
         Catch ex As Exception
             MsgBox("Không lấy được dữ liệu." & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "Thông Báo")
             Throw ex
@@ -44,37 +44,37 @@ Public Class HeThong
 
     Private Sub SaveData()
         Try
-            o.BeginTransaction()
-            o.Add_NewCommand("SELECT * FROM S00T_HeThong", sys_ConData.sys_ConData.cmdType.TableDirect)
-            o.UpdateTable(o.Get_NewCommand(), dtInfo)
-            Dim lstNum As DataRow() = dtInfo.Select("MaTS='FormatNum'")
-            Dim lstNumber As String
-            If lstNum.Length > 0 Then
-                lstNumber = CStr(lstNum(0)("GiaTri"))
+            obj.BeginTransaction()
+            obj.Add_NewCommand("SELECT * FROM S00T_HeThong", sys_ConData.sys_ConData.cmdType.TableDirect)
+            obj.UpdateTable(obj.Get_NewCommand(), dtInfo)
+            Dim rows As DataRow() = dtInfo.Select("MaTS='FormatNum'")
+            Dim formatNum As String
+            If rows.Length > 0 Then
+                formatNum = CStr(rows(0)("GiaTri"))
             Else
-                lstNumber = "#,##0.####"
+                formatNum = "#,##0.####"
             End If
-            lstNum = dtInfo.Select("MaTS='FormatDate'")
-            Dim lstDate As String
-            If lstNum.Length > 0 Then
-                lstDate = CStr(lstNum(0)("GiaTri"))
+            rows = dtInfo.Select("MaTS='FormatDate'")
+            Dim formatDate As String
+            If rows.Length > 0 Then
+                formatDate = CStr(rows(0)("GiaTri"))
             Else
-                lstDate = "dd/MM/yyyy"
+                formatDate = "dd/MM/yyyy"
             End If
-            o.Add_NewCommand("CapNhatDinhDangLuoi", sys_ConData.sys_ConData.cmdType.StoredProcedure)
-            o.Add_MyParametersCommand("@FormatNum", SqlDbType.NVarChar, lstNumber)
-            o.Add_MyParametersCommand("@FormatDate", SqlDbType.NVarChar, lstDate)
-            o.ExecCommand_NoReturn(o.Get_NewCommand())
-            o.CommitTransaction()
+            obj.Add_NewCommand("CapNhatDinhDangLuoi", sys_ConData.sys_ConData.cmdType.StoredProcedure)
+            obj.Add_MyParametersCommand("@FormatNum", SqlDbType.NVarChar, formatNum)
+            obj.Add_MyParametersCommand("@FormatDate", SqlDbType.NVarChar, formatDate)
+            obj.ExecCommand_NoReturn(obj.Get_NewCommand())
+            obj.CommitTransaction()
         Catch ex As Exception
-            o.RollBackTransaction()
+            obj.RollBackTransaction()
             Throw ex
         End Try
     End Sub
 
     Private Sub FormatGrid()
         Try
-            SetFormatGrid(g, "HeThong.g", o, lg)
+            SetFormatGrid(g, "HeThong.g", obj, lg)
             For i As Integer = 1 To g.Cols.Count - 1
                 If g.Cols(i).Width >= 0 And g.Cols(i).Width < 3 Then
                     g.Cols(i).Visible = False

@@ -23,7 +23,7 @@ Module MdConfig
     End Function
     Public Function aaGiaMa(ByVal toDecrypt As String, ByVal key As String, ByVal useHashing As Boolean) As String
         Dim keyArray() As Byte
-        Dim toEncryptArray() As Byte = Convert.FromBase64String(toDecrypt)
+        Dim toDecryptArray() As Byte = Convert.FromBase64String(toDecrypt)
         If useHashing Then
             Dim hashmd5 As New MD5CryptoServiceProvider
             keyArray = hashmd5.ComputeHash(UTF8Encoding.UTF8.GetBytes(key))
@@ -35,7 +35,7 @@ Module MdConfig
         tdes.Mode = CipherMode.ECB
         tdes.Padding = PaddingMode.PKCS7
         Dim cTransform As ICryptoTransform = tdes.CreateDecryptor
-        Dim resultArray As Byte() = cTransform.TransformFinalBlock(toEncryptArray, 0, toEncryptArray.Length)
+        Dim resultArray As Byte() = cTransform.TransformFinalBlock(toDecryptArray, 0, toDecryptArray.Length)
         Return UTF8Encoding.UTF8.GetString(resultArray)
     End Function
 #End Region

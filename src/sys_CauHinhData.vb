@@ -65,9 +65,9 @@ Public Class sys_CauHinhData
         Dim Path As String
         Path = System.Reflection.Assembly.GetExecutingAssembly.CodeBase
         Path = New Uri(Path).LocalPath.Replace("\"c, "/"c)
-        Dim Array() As String
-        Array = Path.Split("/"c)
-        Path = Path.Replace(Array(Array.Length - 1), "")
+        Dim Parts() As String
+        Parts = Path.Split("/"c)
+        Path = Path.Replace(Parts(Parts.Length - 1), "")
         Path = Path + "Setting.config"
         Return Path
     End Function
@@ -131,9 +131,9 @@ Public Class sys_CauHinhData
             Me.Cursor = Cursors.WaitCursor
             ' Field text goes in unescaped; a non-numeric timeout makes SqlConnection reject the
             ' string, and that error is shown by the Catch.
-            Dim connectionString2 As String = "Data Source=" + txtServerName.Text + ";Initial Catalog=" & txtDatabaseName.Text & ";User ID=" & txtUserName.Text & ";Password=" + txtPassword.Text + ";Connect Timeout=" + txtTimeOut.Text + ""
+            Dim connectionString As String = "Data Source=" + txtServerName.Text + ";Initial Catalog=" & txtDatabaseName.Text & ";User ID=" & txtUserName.Text & ";Password=" + txtPassword.Text + ";Connect Timeout=" + txtTimeOut.Text + ""
             Dim cnn As SqlConnection
-            cnn = New SqlConnection(connectionString2)
+            cnn = New SqlConnection(connectionString)
             ' Open performs the real login, so a wrong server, credentials or timeout all end up
             ' in the Catch.
             cnn.Open()

@@ -6,7 +6,7 @@ Public Class sys_Utility
 
     Private dtItem As DataTable
     Private objdata As sys_ConData.sys_ConData
-    Private arr_f As FormCollection
+    Private openForms As FormCollection
 
 #Region "Ham khoi tao"
     Public Sub New()
@@ -1316,12 +1316,12 @@ Public Class sys_Utility
     ''' </summary>
     Public Function aaFormIsLoad(ByVal Form As Form) As Boolean
         Dim flag As Boolean = False
-        arr_f = Application.OpenForms
-        For j As Integer = 0 To arr_f.Count - 1
-            If Form.Name = arr_f(j).Name Then
+        openForms = Application.OpenForms
+        For j As Integer = 0 To openForms.Count - 1
+            If Form.Name = openForms(j).Name Then
                 flag = True
                 For i As Integer = 1 To TotalForm
-                    If myForm(i) Is arr_f(j) Then
+                    If myForm(i) Is openForms(j) Then
                         myForm(i).Activate()
                         myForm(i).WindowState = FormWindowState.Normal
                         Return flag
@@ -1330,7 +1330,7 @@ Public Class sys_Utility
                 Return flag
             End If
         Next
-        TotalForm = arr_f.Count
+        TotalForm = openForms.Count
         Form.Show()
         myForm(TotalForm) = Form
         TotalForm = TotalForm + 1
