@@ -201,7 +201,7 @@ Public Class FormSearch
                     If (dr.Length = 1) Then
                         drItem = dtItem.NewRow
                         For I As Integer = 0 To dr(0).ItemArray.Length - 1
-                            drItem(g.Cols(I + 1).Name) = dr(0).ItemArray(I)
+                            drItem(g.Cols(I + g.Cols.Fixed).Name) = dr(0).ItemArray(I)
                         Next
                         RaiseEvent aaItemSelected(drItem, chkMulti.Checked)
                         If Not chkMulti.Checked Then Me.Close()
@@ -249,12 +249,12 @@ Public Class FormSearch
                 Arrcap = strColCaption.Split("|"c)
                 g.Cols(0).Width = 40
                 For I = g.Cols.Fixed To g.Cols.Count - 1
-                    ' Caption and width index I - 1 because grid column 0 is fixed. There must be
-                    ' at least as many captions and widths as data columns, or the index error is
+                    ' The captions and widths start at the first data column. There must be at
+                    ' least as many captions and widths as data columns, or the index error is
                     ' rethrown.
-                    If (Arrcap(I - 1).Length > 0) Then
-                        g.Cols(I).Caption = Arrcap(I - 1)
-                        g.Cols(I).Width = CInt(arrWidth(I - 1))
+                    If (Arrcap(I - g.Cols.Fixed).Length > 0) Then
+                        g.Cols(I).Caption = Arrcap(I - g.Cols.Fixed)
+                        g.Cols(I).Width = CInt(arrWidth(I - g.Cols.Fixed))
                     End If
                     If g.Cols(I).DataType Is GetType(Double) Or g.Cols(I).DataType Is GetType(Integer) Or g.Cols(I).DataType Is GetType(Decimal) Then
                         g.Cols(I).Format = strFormatNumber
@@ -292,13 +292,13 @@ Public Class FormSearch
             If g.Row < g.Rows.Count - 1 Then
                 g.Row += 1
             ElseIf g.Row = g.Rows.Count - 1 Then
-                g.Row = 1
+                g.Row = g.Rows.Fixed
             End If
         ElseIf (e.KeyCode = Keys.Up) Then
             If (g.Rows.Count <= g.Rows.Fixed) Then Exit Sub
-            If g.Row > 1 Then
+            If g.Row > g.Rows.Fixed Then
                 g.Row -= 1
-            ElseIf g.Row = 1 Then
+            ElseIf g.Row = g.Rows.Fixed Then
                 g.Row = g.Rows.Count - 1
             End If
         ElseIf (e.KeyCode = Keys.Enter) Then
@@ -337,7 +337,7 @@ Public Class FormSearch
                     If (vitri = dtView.Rows.Count) Then vitri = dtView.Rows.Count - 1
                     If (g.Rows.Count > vitri) Then
                         Try
-                            g.Row = vitri + 1
+                            g.Row = vitri + g.Rows.Fixed
                             g.TopRow = g.Row
                         Catch ex As Exception
                             If g.Rows.Count > g.Rows.Fixed Then

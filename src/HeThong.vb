@@ -75,7 +75,7 @@ Public Class HeThong
     Private Sub FormatGrid()
         Try
             SetFormatGrid(g, "HeThong.g", obj, lg)
-            For i As Integer = 1 To g.Cols.Count - 1
+            For i As Integer = g.Cols.Fixed To g.Cols.Count - 1
                 If g.Cols(i).Width >= 0 And g.Cols(i).Width < 3 Then
                     g.Cols(i).Visible = False
                 End If
