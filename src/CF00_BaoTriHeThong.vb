@@ -19,7 +19,7 @@ Public Class CF00_BaoTriHeThong
                 Exit Sub
             End If
 
-            Dim str2 As String
+            Dim strLine As String
             Dim fileName As String = txtDuongDan.Text
             Dim sr As StreamReader
             Try
@@ -27,8 +27,8 @@ Public Class CF00_BaoTriHeThong
                 ' Peek returns -1 at end of file. Each line gets a line break in front, so the
                 ' text starts with an empty line.
                 Do While sr.Peek <> -1
-                    str2 = sr.ReadLine
-                    txtNoiDung.Text = txtNoiDung.Text + vbCrLf + str2
+                    strLine = sr.ReadLine
+                    txtNoiDung.Text = txtNoiDung.Text + vbCrLf + strLine
                 Loop
 
                 sr.Close()

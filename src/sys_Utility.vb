@@ -1276,14 +1276,14 @@ Public Class sys_Utility
 #Region "Kiem tra nhap ma chuong trinh"
     Public Shared Function KiemTraQuyTacNhapMaChuongTrinh(ByVal strText As String, ByRef strMsg As String) As Boolean
         Try
-            Dim Table_Cha As New DataTable
+            Dim Table_QuyTac As New DataTable
             Dim strSource As String
             Try
                 ' The forbidden characters come from the first cell of the first row of
                 ' xmlQuyTacNhapMa.xml in the program folder. A missing file, an unreadable file or
                 ' one with no rows falls back to the built-in list below.
-                Table_Cha.ReadXml(Application.StartupPath & "\xmlQuyTacNhapMa.xml")
-                strSource = Table_Cha.Rows(0).Item(0)
+                Table_QuyTac.ReadXml(Application.StartupPath & "\xmlQuyTacNhapMa.xml")
+                strSource = Table_QuyTac.Rows(0).Item(0)
             Catch ex As Exception
                 strSource = "ăâáàảãạắằẳẵặấầẩẫậáàảãạăắằẳẵặâấầẩẫậêếềểễệóòỏõọôốồổỗộơớờởỡợúùủũụưứừửữựđ~@#$%^&*()+=\[]{}‘'"";,/?|íìỉĩịýỳỷỹỵ "
             End Try
